@@ -320,13 +320,10 @@ Public Class ServerInfo
             Description = .Description
             Genre = .Genre
 
+            ' The flag is set before the primary host, so its swap cannot change the copied host.
+            IsSecondaryHostEnabled = .IsSecondaryHostEnabled
             PrimaryHost = .PrimaryHost
             SecondaryHost = .SecondaryHost
-            ' The primary host is set before this flag, so when the flag changes its setter
-            ' may still swap the copied host. A source host "streaming.encoderhost.example"
-            ' with the secondary enabled arrives here as "streaminga.encoderhost.example" on a
-            ' target that had it disabled.
-            IsSecondaryHostEnabled = .IsSecondaryHostEnabled
 
             Port = .Port
             Protocol = .Protocol
