@@ -72,7 +72,7 @@ Public Interface IEncoderManager
         Public Overrides Function ToString() As String
             ' For example, BooleanResult(False, "busy") gives "False busy", and
             ' BooleanResult(True) gives "True".
-            Return String.Format("{0}", Result.ToString) & MyBase.ToString
+            Return Result.ToString & MyBase.ToString
         End Function
     End Class
 
@@ -113,7 +113,7 @@ Public Interface IEncoderManager
 
 
         Public Overrides Function ToString() As String
-            Return String.Format("{0}", Result.ToString) & MyBase.ToString
+            Return Result.ToString & MyBase.ToString
         End Function
     End Class
 
@@ -155,7 +155,7 @@ Public Interface IEncoderManager
         Public Overrides Function ToString() As String
             ' Double.ToString() uses the current culture, so the decimal separator in this
             ' text depends on the machine.
-            Return String.Format("{0}", Result.ToString) & MyBase.ToString
+            Return Result.ToString & MyBase.ToString
         End Function
 
     End Class
@@ -239,7 +239,7 @@ Public Interface IEncoderManager
 
         Public Overrides Function ToString() As String
             ' A Nothing Result adds nothing, so the text is then only the messages.
-            Return String.Format("{0}", Result?.ToString) & MyBase.ToString
+            Return Result?.ToString & MyBase.ToString
         End Function
     End Class
 
